@@ -6,6 +6,7 @@ Imports Cylaza.Sysatro.CAS.Core
 
 Public Class EMR_LabResultTreeView
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Protected WithEvents ScriptManager1 As Global.System.Web.UI.ScriptManager
     Protected WithEvents UpdateProgress1 As Global.System.Web.UI.UpdateProgress
