@@ -1,5 +1,3 @@
-Imports Mono.Data.Sqlite
-
 ''' <summary>The rules of the business classes, on a new database made from the schema and TestData.sql.</summary>
 Public Class BusinessRulesTests
     Shared Sub New()

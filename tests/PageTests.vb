@@ -1,7 +1,3 @@
-Imports System.Net
-Imports System.Net.Http
-Imports System.Text.RegularExpressions
-
 ''' <summary>The page's jobs over HTTP, against the site that ./run.sh test starts with TestData.sql loaded.</summary>
 Public Class PageTests
     Private Shared ReadOnly Site As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8085/")

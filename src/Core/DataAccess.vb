@@ -1,5 +1,3 @@
-Imports Mono.Data.Sqlite
-
 Namespace Cylaza.Sysatro.CAS.Core
     ''' <summary>Reads the EMR database (SQLite) for the business classes.</summary>
     Public Class DataAccess
@@ -12,8 +10,9 @@ Namespace Cylaza.Sysatro.CAS.Core
         Public Shared Function GetTable(sql As String, ParamArray values() As Object) As DataTable
             Using con As New SqliteConnection(ConnectionString), cmd As New SqliteCommand(sql, con), adapter As New SqliteDataAdapter(cmd)
                 For i As Integer = 0 To values.Length - 1
-                    If TypeOf values(i) Is DateTime Then values(i) = CDate(values(i)).ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
+                    Dim value As Object = values(i)
+                    If TypeOf value Is DateTime Then value = CDate(value).ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)
+                    cmd.Parameters.AddWithValue("@p" & i, value)
                 Next
                 Dim dt As New DataTable
                 adapter.Fill(dt)

@@ -1,5 +1,3 @@
-Imports System.Security.Cryptography
-
 Namespace Cylaza.Sysatro.CAS.Core
     Public Class GenFunction
         ''' <summary>Parses text in exactly that format into value; value stays as it was when the text does not parse.</summary>

@@ -1,5 +1,3 @@
-Imports Cylaza.Sysatro.CAS.Domain
-
 Namespace Cylaza.Sysatro.CAS.Core
     Public Class SettingsBLL
         Public Function GetHospitalSettings() As HospitalSettingsDto
