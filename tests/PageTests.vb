@@ -30,6 +30,12 @@ Public Class PageTests
         Return Text(PagePath, form)
     End Function
 
+    ''' <summary>The page method's chart XML for TEST1's Total Cholesterol between these dates.</summary>
+    Private Function ChartXml(fromDate As String, toDate As String) As String
+        Dim body As String = "{""paramData"":{""pt_no"":""TEST1"",""FromDate"":""" & fromDate & """,""ToDate"":""" & toDate & """,""PdCodesub"":""TPD1.1"",""Desc"":""Total Cholesterol""}}"
+        Return Regex.Unescape(Client.PostAsync(PagePath & "/LabResultChart", New StringContent(body, Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result)
+    End Function
+
     <Fact>
     Public Sub OpenPageSendsToSignInThenShowsTheSearchForm()
         Dim response As HttpResponseMessage = Send(PagePath)
@@ -72,16 +78,14 @@ Public Class PageTests
 
     <Fact>
     Public Sub ChartDataHoldsOnlyThatTestsResultsAndRanges()
-        Dim body As String = "{""paramData"":{""pt_no"":""TEST1"",""FromDate"":"""",""ToDate"":"""",""PdCodesub"":""TPD1.1"",""Desc"":""Total Cholesterol""}}"
-        Dim chart As String = Regex.Unescape(Client.PostAsync(PagePath & "/LabResultChart", New StringContent(body, Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result)
+        Dim chart As String = ChartXml("", "")
         For Each part As String In {"caption='Total Cholesterol'", "<category Label='10/01/2026 09:15 AM'/><category Label='05/03/2026 08:00 AM'/>",
                                     "<set value='180' /> <set value='240' />", "endValue='200' color='#ffa500' displayValue='NR'", "startValue='300'  color='#ff0000' displayvalue='  PR(Max)'"}
             Assert.Contains(part, chart)
         Next
         Assert.DoesNotContain("PR(Min)", chart)
         Assert.DoesNotContain("'150'", chart)
-        body = body.Replace("""FromDate"":""""", """FromDate"":""01/03/2026""").Replace("""ToDate"":""""", """ToDate"":""31/03/2026""")
-        chart = Regex.Unescape(Client.PostAsync(PagePath & "/LabResultChart", New StringContent(body, Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result)
+        chart = ChartXml("01/03/2026", "31/03/2026")
         Assert.Contains("<set value='240' /> </dataset>", chart)
         Assert.DoesNotContain("'180'", chart)
     End Sub
