@@ -50,6 +50,16 @@ Public Class EMR_LabResultTreeView
             Dim stPatientID As String = txtPatientID.Value
             If stPatientID.Length > 0 Then
                 dt = patBll.GetPatientById(stPatientID.Trim(), "", "", "", "")
+                'Nothing of the patient shown before stays: no photo, no VIP mark, and for an unknown number no details
+                imgPhoto.Src = "../Img/nophoto.png"
+                imgVIP.Visible = False
+                imgVVIP.Visible = False
+                If dt.Rows.Count = 0 Then
+                    For Each label As HtmlControls.HtmlGenericControl In {lblPatientId, lblPatientName, lblPatientAge, lblPatientContact, lblpatientInsurance, lblPatientAddress, lblPatientOccupation}
+                        label.InnerText = ""
+                    Next
+                    Return True
+                End If
                 lblPatientId.InnerText = dt.Rows(0)("PT_NO")
                 lblPatientName.InnerText = StrConv(dt.Rows(0)("PTC_PTNAME"), VbStrConv.ProperCase)
                 lblPatientDob.InnerText = Sex
@@ -153,6 +163,8 @@ Public Class EMR_LabResultTreeView
         End If
         If Page = "LabResultView" Then
             Dim decryptSession As String
+            'A search loads only the patient of a signed link, and none when the link fails
+            txtPatientID.Value = ""
             decryptSession = genFn.GetHMACSHA256(Request("Pt_No").ToString, "HMAC_KEY_PLACEHOLDER", True)
             If decryptSession = Request("Session").ToString Then
                 Dim PortalUserBLL As PortalUserBLL = New PortalUserBLL
@@ -161,6 +173,7 @@ Public Class EMR_LabResultTreeView
                     Session("HoCode") = Request("HoCode")
                     Session("UserName") = obPortalSetting.Rows(0)("USC_NAME") & ""
                     Session("UserCode") = obPortalSetting.Rows(0)("PSC_DEFPORTALUSCODE") & ""
+                    txtPatientID.Value = Request("Pt_No")
                 Else
                     genFn.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & ", APIResultPreview: Portal User is not configured in portal settings", Nothing, "", "")
                     RunScript("$('form').hide();", True)
@@ -378,6 +391,7 @@ Public Class EMR_LabResultTreeView
         Dim NormLowerRangeValue As String = ""
         Dim NormHighRangeValue As String = ""
         Dim DataTemp As String = ""
+        genFn.CheckSession()
         If paramData("FromDate") <> "" Then
             genFn.ConvertToDate(paramData("FromDate"), fromDate, "dd/MM/yyyy")
             genFn.ConvertToDate(paramData("ToDate"), toDate, "dd/MM/yyyy")
@@ -470,7 +484,7 @@ Public Class EMR_LabResultTreeView
                     sbHtml.Append("<tr>")
                     sbHtml.Append("<td style='padding-right:8px;vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);color:gray'>" & SrlNo & ".")
                     sbHtml.Append("</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);white-space: pre-wrap;word-break: break-word;'>")
-                    sbHtml.Append(StrConv(dtRow("GenericName") & IIf(IsDBNull(dtRow("MedicineItem")), "", " (" & dtRow("MedicineItem") & ") "), VbStrConv.ProperCase))
+                    sbHtml.Append(HttpUtility.HtmlEncode(StrConv(dtRow("GenericName") & IIf(IsDBNull(dtRow("MedicineItem")), "", " (" & dtRow("MedicineItem") & ") "), VbStrConv.ProperCase)))
                     sbHtml.Append("</td></tr>")
                 Next
                 For Each dtRow As DataRow In OtherAllergic.Select
@@ -481,7 +495,7 @@ Public Class EMR_LabResultTreeView
                     sbHtml.Append("<tr>")
                     sbHtml.Append("<td style='padding-right:8px;vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);color:gray'>" & SrlNo & ".")
                     sbHtml.Append("</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);white-space: pre-wrap;word-break: break-word;'>")
-                    sbHtml.Append(StrConv(dtRow("ALGYTYPE") & " (" & dtRow("OTHERALLERGY") & ") ", VbStrConv.ProperCase))
+                    sbHtml.Append(HttpUtility.HtmlEncode(StrConv(dtRow("ALGYTYPE") & " (" & dtRow("OTHERALLERGY") & ") ", VbStrConv.ProperCase)))
                     sbHtml.Append("</td></tr>")
                 Next
                 If Not NoknownAllergic Is Nothing AndAlso NoknownAllergic.Rows.Count > 0 Then
@@ -491,7 +505,7 @@ Public Class EMR_LabResultTreeView
                     If NoknownAllergic.Rows(0)("OTHERALLERGY").ToString.ToUpper = "NKA" Then
                         sbHtml.Append("No Known Allergies")
                     Else
-                        sbHtml.Append(NoknownAllergic.Rows(0)("OTHERALLERGY"))
+                        sbHtml.Append(HttpUtility.HtmlEncode(NoknownAllergic.Rows(0)("OTHERALLERGY")))
                     End If
                     sbHtml.Append("</td></tr>")
                 End If

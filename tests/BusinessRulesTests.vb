@@ -43,7 +43,7 @@ Public Class BusinessRulesTests
         Assert.Equal({"AMOXICILLIN", "ASPIRIN"}, Column(drugs, "GenericName"))
         Assert.True(IsDBNull(drugs.Rows(1)("MedicineItem")))
         Assert.Single(bll.RetrieveAsDt("TEST1", 1, "D").Rows)
-        Assert.Equal({"PEANUTS"}, Column(bll.RetrieveAsDt("TEST1", 50, "X"), "OTHERALLERGY"))
+        Assert.Equal({"PEANUTS & CASHEWS"}, Column(bll.RetrieveAsDt("TEST1", 50, "X"), "OTHERALLERGY"))
         Assert.Empty(bll.RetrieveAsDt("TEST1", 50, "").Rows)
         Assert.Equal({"NKA"}, Column(bll.RetrieveAsDt("TEST2", 50, ""), "OTHERALLERGY"))
     End Sub

@@ -3,6 +3,7 @@ Public Class PageTests
     Private Shared ReadOnly Site As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8085/")
     Private Const PagePath As String = "EMR/LabResultTreeView.aspx"
     Private ReadOnly Client As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False, .CookieContainer = New CookieContainer()}) With {.BaseAddress = New Uri(Site)}
+    Private LastPage As String
 
     Private Function Send(path As String, Optional form As Dictionary(Of String, String) = Nothing) As HttpResponseMessage
         If form Is Nothing Then Return Client.GetAsync(path).Result
@@ -17,9 +18,9 @@ Public Class PageTests
         Send("SignIn.aspx?ReturnUrl=%2f" & PagePath, New Dictionary(Of String, String) From {{"UserCode", "U1"}, {"UserName", "Doctor"}, {"HoCode", "TH1"}})
     End Sub
 
-    ''' <summary>Search (the BtnShow postback) with the page's state and these fields.</summary>
-    Private Function Search(ParamArray fields() As String) As String
-        Dim page As String = Text(PagePath)
+    ''' <summary>Search (the BtnShow postback) at that address with these fields, from the page that the last search answered, else a new one.</summary>
+    Private Function Search(path As String, ParamArray fields() As String) As String
+        Dim page As String = If(LastPage, Text(path))
         Dim form As New Dictionary(Of String, String) From {{"__EVENTTARGET", "BtnShow"}, {"__EVENTARGUMENT", ""}}
         For Each name As String In {"__VIEWSTATE", "__EVENTVALIDATION"}
             form(name) = Regex.Match(page, "id=""" & name & """ value=""([^""]*)""").Groups(1).Value
@@ -27,7 +28,8 @@ Public Class PageTests
         For i As Integer = 0 To fields.Length - 1 Step 2
             form(fields(i)) = fields(i + 1)
         Next
-        Return Text(PagePath, form)
+        LastPage = Text(path, form)
+        Return LastPage
     End Function
 
     ''' <summary>The page method's chart XML for TEST1's Total Cholesterol between these dates.</summary>
@@ -53,9 +55,9 @@ Public Class PageTests
     <Fact>
     Public Sub SearchShowsThePatientAllergiesAndResultTree()
         SignIn()
-        Dim page As String = Search("txtPatientID", " test1")
+        Dim page As String = Search(PagePath, "txtPatientID", " test1")
         For Each part As String In {">TEST1</div>", "John Smith", "Male/ 45Y 2M", "Contacts : 9876543210", "Star Health", "12 Main Road, Kochi, 682001", "Teacher",
-                                    "src=""../Img\PatientPhoto\test1.jpg""", "id=""imgVIP""", "Allergies ( 3 Nos. )", "Amoxicillin (Amoxil 500)", "Food (Peanuts)",
+                                    "src=""../Img\PatientPhoto\test1.jpg""", "id=""imgVIP""", "Allergies ( 3 Nos. )", "Amoxicillin (Amoxil 500)", "Food (Peanuts &amp; Cashews)",
                                     "LAB RESULTS", "Biochemistry", "Haematology", "data-pdcodesub='TPD1.2'", "Triglycerides", "PdCodeSub=TPD2.1",
                                     "RADIOLOGY RESULTS", "X-Ray", "data-scanpdcode='TPD3'", "RadiologyResults.aspx?PT_NO=TEST1&amp;PdCode=TPD3"}
             Assert.Contains(part, page)
@@ -66,18 +68,24 @@ Public Class PageTests
     <Fact>
     Public Sub SearchWarnsOfAMissingIdWrongDatesAndNoResults()
         SignIn()
-        Assert.Contains("ShowError('Warning', 'Enter Patient ID')", Search("txtPatientID", " "))
-        Assert.Contains("ShowError('Warning', 'From date cannot be greater than To date')", Search("txtPatientID", "TEST1", "chkDatewise", "on", "TxtFromDate", "02/03/2026", "TxttoDate", "01/03/2026"))
-        Dim dated As String = Search("txtPatientID", "TEST1", "chkDatewise", "on", "TxtFromDate", "01/02/2026", "TxttoDate", "28/02/2026")
+        Assert.Contains("ShowError('Warning', 'Enter Patient ID')", Search(PagePath, "txtPatientID", " "))
+        Assert.Contains("ShowError('Warning', 'From date cannot be greater than To date')", Search(PagePath, "txtPatientID", "TEST1", "chkDatewise", "on", "TxtFromDate", "02/03/2026", "TxttoDate", "01/03/2026"))
+        Dim dated As String = Search(PagePath, "txtPatientID", "TEST1", "chkDatewise", "on", "TxtFromDate", "01/02/2026", "TxttoDate", "28/02/2026")
         Assert.Contains("data-pdcodesub='TPD2.1'", dated)
         Assert.DoesNotContain("data-pdcodesub='TPD1.1'", dated)
-        Dim none As String = Search("txtPatientID", "TEST2")
+        Dim unknown As String = Search(PagePath, "txtPatientID", "NOSUCH")
+        Assert.DoesNotContain("John Smith", unknown)
+        Assert.DoesNotContain("imgVIP", unknown)
+        Dim none As String = Search(PagePath, "txtPatientID", "TEST2")
         Assert.Contains("Results not found", none)
         Assert.Contains("No Known Allergies", none)
+        Assert.DoesNotContain("test1.jpg", none)
     End Sub
 
     <Fact>
     Public Sub ChartDataHoldsOnlyThatTestsResultsAndRanges()
+        Assert.DoesNotContain("<chart", ChartXml("", ""))
+        SignIn()
         Dim chart As String = ChartXml("", "")
         For Each part As String In {"caption='Total Cholesterol'", "<category Label='10/01/2026 09:15 AM'/><category Label='05/03/2026 08:00 AM'/>",
                                     "<set value='180' /> <set value='240' />", "endValue='200' color='#ffa500' displayValue='NR'", "startValue='300'  color='#ff0000' displayvalue='  PR(Max)'"}
@@ -98,6 +106,7 @@ Public Class PageTests
         Assert.Contains("$('#divTools').hide();", page)
         Assert.Contains("$(""#txtPatientID"").val('TEST1');", page)
         Assert.Equal(HttpStatusCode.OK, Send(PagePath).StatusCode)
+        Assert.Contains("John Smith", Search(link & session & "&HoCode=TH1"))
         Dim wrong As String = Text(link & "0" & session.Substring(1) & "&HoCode=TH1")
         Assert.StartsWith("Authentication failed", wrong)
         Assert.Contains("$('form').hide();", wrong)
