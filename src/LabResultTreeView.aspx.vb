@@ -39,7 +39,7 @@ Public Class EMR_LabResultTreeView
     Protected WithEvents form1 As Global.System.Web.UI.HtmlControls.HtmlForm
 
     Private Function LoadPatientInfo() As Boolean
-        Dim dt As New DataTable, dtContacts As DataTable
+        Dim dt As New DataTable
         Dim patBll As New PatientBLL()
         Dim GenFun As New GenFunction
         Dim Sex As String = ""
@@ -381,7 +381,6 @@ Public Class EMR_LabResultTreeView
         Dim html As Text.StringBuilder = New StringBuilder()
         Dim fromDate As DateTime
         Dim toDate As DateTime
-        Dim Result As String
         Dim genFn As GenFunction = New GenFunction()
         Dim dataset As String = ""
 
@@ -451,8 +450,7 @@ Public Class EMR_LabResultTreeView
                 html.Append(dataset & "</chart>")
             End If
         End If
-        Result = html.ToString()
-        Return Result
+        Return html.ToString()
     End Function
     Private Function LoadAllergies() As Boolean
         Dim allergiesBll As New AllergiesBLL()
@@ -460,7 +458,6 @@ Public Class EMR_LabResultTreeView
         Dim OtherAllergic As DataTable
         Dim NoknownAllergic As DataTable
         Dim sbHtml As Text.StringBuilder
-        Dim Result As Boolean
         Dim SrlNo As Integer
         Dim Allergies As String = ""
         sbHtml = New Text.StringBuilder()
