@@ -236,7 +236,7 @@ Public Class EMR_LabResultTreeView
                         Script & "});"
         End If
         ScriptManager.RegisterClientScriptBlock(Me, Me.GetType,
-                                 DateTime.Now.ToString("yyyyMMddHHmmss") & CStr(Rnd(1500)),
+                                 DateTime.Now.ToString("yyyyMMddHHmmss") & Rnd(1500),
                                     Script, True)
     End Sub
 
