@@ -162,11 +162,11 @@ Public Class EMR_LabResultTreeView
             Page = Request("Page")
         End If
         If Page = "LabResultView" Then
-            Dim decryptSession As String
+            Dim expectedSession As String
             'A search loads only the patient of a signed link, and none when the link fails
             txtPatientID.Value = ""
-            decryptSession = genFn.GetHMACSHA256(Request("Pt_No").ToString, "HMAC_KEY_PLACEHOLDER", True)
-            If decryptSession = Request("Session").ToString Then
+            expectedSession = genFn.GetHMACSHA256(Request("Pt_No").ToString, "HMAC_KEY_PLACEHOLDER", True)
+            If expectedSession = Request("Session").ToString Then
                 Dim PortalUserBLL As PortalUserBLL = New PortalUserBLL
                 Dim obPortalSetting As DataTable = PortalUserBLL.GetPortalSettings(Request("HoCode"))
                 If Not IsNothing(obPortalSetting) AndAlso obPortalSetting.Rows.Count > 0 Then
