@@ -1,4 +1,4 @@
-''' <summary>The page's jobs over HTTP, against the site that ./run.sh test starts with TestData.sql loaded.</summary>
+''' <summary>What the page does, over HTTP, against the site that ./run.sh test starts with TestData.sql loaded.</summary>
 Public Class PageTests
     Private Shared ReadOnly Site As String = If(Environment.GetEnvironmentVariable("SITE_URL"), "http://127.0.0.1:8085/")
     Private Const PagePath As String = "EMR/LabResultTreeView.aspx"
